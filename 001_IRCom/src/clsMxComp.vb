@@ -802,6 +802,10 @@ End Class
 ''' 親コンポーネントオプション構造体
 ''' </summary>
 Public Class clsOption
+    Public Enum enumcomSystem
+        WinCPU
+        MXComponent
+    End Enum
     ''' <summary>
     ''' ログファイルフラグ
     ''' </summary>

@@ -1,8 +1,4 @@
 Module mdlGlobal
-    Public Enum comSystem
-        WinCPU
-        MXComponent
-    End Enum
     Public Const c_XBOF As Byte = &HFF
     Public Const c_BOF As Byte = &HC0
     Public Const c_EOF As Byte = &HC1
