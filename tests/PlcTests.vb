@@ -1,0 +1,149 @@
+Imports System.Reflection
+
+' clsPlc (WinCPU mode) and clsMxComp (MX Component mode) as frmMain joins them: loaded from their
+' shipped XML files, given the readings of one frame as ViewUpdate sets them and the error flag
+' that frmMain_Load sets, connected, and the WinForms timer pumped. The device stand-ins keep the
+' PLC's memory in DeviceMemory.txt.
+Public Class PlcTests
+    Implements IDisposable
+
+    Private ReadOnly _memory As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DeviceMemory.txt")
+    Private ReadOnly _plc As IRCom.clsPlc = LoadShipped(Of IRCom.clsPlc)("clsPlc.xml")
+    Private ReadOnly _mx As IRCom.clsMxComp = LoadShipped(Of IRCom.clsMxComp)("clsMxComp.xml")
+    Private ReadOnly _errors As New List(Of String)
+
+    Public Sub New()
+        File.Delete(_memory)
+        AddHandler _plc.PlcError, Sub() _errors.Add(_plc.ErrorMessage)
+        AddHandler _mx.ComError, Sub() _errors.Add(_mx.ErrorMessage)
+        SetReadings(_plc.ProtocolID, _plc.SoftVersion, _plc.ReceptacleType, _plc.TankVolume, _plc.FillCommand, _plc.OptionData, _plc.Pressure, _plc.Temperature)
+        SetReadings(_mx.ProtocolID, _mx.SoftVersion, _mx.ReceptacleType, _mx.TankVolume, _mx.FillCommand, _mx.OptionData, _mx.Pressure, _mx.Temperature)
+        _plc.ErrorFlag.strVal = "0"
+        _mx.ErrorFlag.strVal = "0"
+        _mx.ScanInterval = 50
+    End Sub
+
+    Private Function Memory() As Dictionary(Of String, String)
+        If Not File.Exists(_memory) Then Return New Dictionary(Of String, String)
+        Return File.ReadAllLines(_memory).Select(Function(line) line.Split("="c)).ToDictionary(Function(pair) pair(0), Function(pair) pair(1))
+    End Function
+
+    Private Sub SetMemory(key As String, value As String)
+        Dim words As Dictionary(Of String, String) = Memory()
+        words(key) = value
+        File.WriteAllLines(_memory, words.Select(Function(pair) pair.Key & "=" & pair.Value))
+    End Sub
+
+    Private Shared Sub SetReadings(protocolID As Object, softVersion As Object, receptacleType As Object, tankVolume As Object,
+                                   fillCommand As Object, optionData As Object, pressure As Object, temperature As Object)
+        protocolID.strVal = "AB12"
+        softVersion.strVal = "1.23"
+        receptacleType.strVal = "H70"
+        tankVolume.strVal = "4000"
+        fillCommand.strVal = "Dyna"
+        optionData.strVal = "xyz"
+        pressure.strVal = "35.5"
+        temperature.strVal = "298.2"
+    End Sub
+
+    <Fact>
+    Public Sub WinCpuWritesTheScaledReadings()
+        _plc.ComConnect.strVal = "1"
+        _plc.clearVal()
+        Assert.True(_plc.ConnectPLC())
+        Assert.True(PumpUntil(Function() _plc.WatchDog.strVal = "2"))
+        Assert.Empty(_errors)
+        Dim words = Memory()
+        Assert.Equal({"65", "66", "49", "50", "0"}, {words("13:100"), words("13:101"), words("13:102"), words("13:103"), words("13:104")})
+        Assert.Equal("123", words("13:112"))
+        Assert.Equal("4", words("13:113"))
+        Assert.Equal("-25536", words("13:114"))
+        Assert.Equal("1", words("13:115"))
+        Assert.Equal({"120", "121", "122", "0"}, {words("13:116"), words("13:117"), words("13:118"), words("13:119")})
+        Assert.Equal("355", words("13:128"))
+        Assert.Equal("252", words("13:129"))
+        Assert.Equal("1", words("13:130"))
+        Assert.Equal("0", words("13:131"))
+        Assert.Equal("1", words("13:132"))
+    End Sub
+
+    <Fact>
+    Public Sub MxComponentWritesTheScaledReadings()
+        _mx.ComConnect.strVal = "1"
+        _mx.clearVal()
+        Assert.Equal(0, _mx.comOpne())
+        Assert.True(PumpUntil(Function() _mx.WatchDog.strVal = "1"))
+        Assert.Empty(_errors)
+        Dim words = Memory()
+        Assert.Equal({"65", "66", "49", "50", "0"}, {words("Write100"), words("Write101"), words("Write102"), words("Write103"), words("Write104")})
+        Assert.Equal("123", words("Write112"))
+        Assert.Equal("4", words("Write113"))
+        Assert.Equal("40000", words("Write114"))
+        Assert.Equal("1", words("Write115"))
+        Assert.Equal({"120", "121", "122", "0"}, {words("Write116"), words("Write117"), words("Write118"), words("Write119")})
+        Assert.Equal("355", words("Write128"))
+        Assert.Equal("252", words("Write129"))
+        Assert.Equal("0", words("Write130"))
+        Assert.Equal("0", words("Write131"))
+        Assert.Equal("1", words("Write132"))
+    End Sub
+
+    <Fact>
+    Public Sub WatchDogWrapsAfter9999()
+        _plc.WatchDog.strVal = "9999"
+        Assert.True(_plc.ConnectPLC())
+        Assert.True(PumpUntil(Function() _plc.WatchDog.strVal = "0"))
+        Assert.Equal("9999", Memory()("13:130"))
+    End Sub
+
+    <Fact>
+    Public Sub StartFlagStartsAndEndsTheSession()
+        Dim changes As Integer = 0
+        AddHandler _plc.ChangeStatus, Sub() changes += 1
+        Assert.True(_plc.ConnectPLC())
+        SetMemory("13:200", "1")
+        Assert.True(PumpUntil(Function() changes = 1))
+        Assert.True(_plc.LoggingStatus)
+        Assert.NotEqual(Date.MinValue, _plc.StartTime)
+        Assert.Equal(Date.MinValue, _plc.EndTime)
+
+        SetMemory("13:200", "0")
+        Assert.True(PumpUntil(Function() changes = 2))
+        Assert.False(_plc.LoggingStatus)
+        Assert.NotEqual(Date.MinValue, _plc.EndTime)
+        Assert.Equal(Date.MinValue, _plc.StartTime)
+        Assert.Empty(_errors)
+    End Sub
+
+    <Fact>
+    Public Sub MxStartFlagRaisesChangeStatus()
+        Dim changes As Integer = 0
+        AddHandler _mx.ChangeStatus, Sub() changes += 1
+        Assert.Equal(0, _mx.comOpne())
+        SetMemory("Read200", "1")
+        Assert.True(PumpUntil(Function() changes = 1))
+        Assert.True(_mx.LoggingStatus)
+        Assert.NotEqual(Date.MinValue, _mx.StartTime)
+        SetMemory("Read200", "0")
+        Assert.True(PumpUntil(Function() changes = 2))
+        Assert.NotEqual(Date.MinValue, _mx.EndTime)
+    End Sub
+
+    <Fact>
+    Public Sub ReadingThePlcCannotTakeIsReportedWithItsIndex()
+        _plc.ProtocolID.strVal = "THIRTEEN-CHAR"
+        _mx.ProtocolID.strVal = "THIRTEEN-CHAR"
+        Assert.True(_plc.ConnectPLC())
+        Assert.Equal(0, _mx.comOpne())
+        Assert.True(PumpUntil(Function() _errors.Count >= 2))
+        Assert.Contains(_errors, Function(message) message.EndsWith(":index = 0"))
+        Assert.All(_errors, Sub(message) Assert.EndsWith("index = 0", message))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each owner As Object In {_plc, _mx}
+            Dim timer = CType(owner.GetType().GetField("_timer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), Timer)
+            timer.Dispose()
+        Next
+    End Sub
+End Class
