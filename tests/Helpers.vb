@@ -13,6 +13,16 @@ Public Module Helpers
         End Using
     End Function
 
+    ''' <summary>
+    ''' Points the desktop, where the programs write their CSV files, at a new folder of the test's.
+    ''' Mono reads HOME once per process, but XDG_DESKTOP_DIR on each call.
+    ''' </summary>
+    Public Function UseOwnDesktop() As String
+        Dim desktop As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName(), "Desktop")
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", desktop)
+        Return desktop
+    End Function
+
     ''' <summary>Pumps the WinForms message loop, so its timers tick, until done or timed out.</summary>
     Public Function PumpUntil(done As Func(Of Boolean), Optional timeoutMs As Integer = 5000) As Boolean
         Dim watch As Stopwatch = Stopwatch.StartNew()
