@@ -46,16 +46,16 @@ Namespace DmitryBrant.CustomControls
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             e.Graphics.Clear(ColorBackground)
             If ArrayCount < 1 Then Return
-            Dim cells As List(Of String) = Me.Cells()
+            Dim shown As List(Of String) = Cells()
             Dim width As Single = CSng(ClientSize.Width / ArrayCount)
             Using font As New Font(FontFamily.GenericMonospace, Math.Max(1.0F, ClientSize.Height * 0.6F), FontStyle.Bold, GraphicsUnit.Pixel),
                   dark As New SolidBrush(ColorDark), light As New SolidBrush(ColorLight),
-                  format As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+                  format As New StringFormat(StringFormatFlags.NoWrap) With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
                 For i As Integer = 0 To ArrayCount - 1
                     Dim cell As New RectangleF(i * width, 0, width, ClientSize.Height)
-                    Dim index As Integer = i - (ArrayCount - cells.Count)
+                    Dim index As Integer = i - (ArrayCount - shown.Count)
                     If index >= 0 Then
-                        e.Graphics.DrawString(cells(index), font, light, cell, format)
+                        e.Graphics.DrawString(shown(index), font, light, cell, format)
                     Else
                         e.Graphics.DrawString("8", font, dark, cell, format)
                     End If

@@ -46,6 +46,16 @@ Public Class PlcTests
         temperature.strVal = "298.2"
     End Sub
 
+    ''' <summary>The words one set of readings leaves in the device memory, under one mode's keys.</summary>
+    Private Sub AssertScaledReadings(key As Func(Of Integer, String), tankVolume As String, watchDog As String)
+        Dim words = Memory()
+        Dim word As Func(Of Integer, String) = Function(number) words(key(number))
+        Assert.Equal({"65", "66", "49", "50", "0"}, {100, 101, 102, 103, 104}.Select(word))
+        Assert.Equal({"123", "4", tankVolume, "1"}, {112, 113, 114, 115}.Select(word))
+        Assert.Equal({"120", "121", "122", "0"}, {116, 117, 118, 119}.Select(word))
+        Assert.Equal({"355", "252", watchDog, "0", "1"}, {128, 129, 130, 131, 132}.Select(word))
+    End Sub
+
     <Fact>
     Public Sub WinCpuWritesTheScaledReadings()
         _plc.ComConnect.strVal = "1"
@@ -53,18 +63,8 @@ Public Class PlcTests
         Assert.True(_plc.ConnectPLC())
         Assert.True(PumpUntil(Function() _plc.WatchDog.strVal = "2"))
         Assert.Empty(_errors)
-        Dim words = Memory()
-        Assert.Equal({"65", "66", "49", "50", "0"}, {words("13:100"), words("13:101"), words("13:102"), words("13:103"), words("13:104")})
-        Assert.Equal("123", words("13:112"))
-        Assert.Equal("4", words("13:113"))
-        Assert.Equal("-25536", words("13:114"))
-        Assert.Equal("1", words("13:115"))
-        Assert.Equal({"120", "121", "122", "0"}, {words("13:116"), words("13:117"), words("13:118"), words("13:119")})
-        Assert.Equal("355", words("13:128"))
-        Assert.Equal("252", words("13:129"))
-        Assert.Equal("1", words("13:130"))
-        Assert.Equal("0", words("13:131"))
-        Assert.Equal("1", words("13:132"))
+        ' Over 32767 the tank volume keeps its unsigned pattern: 40000 is -25536 as a word.
+        AssertScaledReadings(Function(number) "13:" & number, "-25536", "1")
     End Sub
 
     <Fact>
@@ -74,18 +74,7 @@ Public Class PlcTests
         Assert.Equal(0, _mx.comOpne())
         Assert.True(PumpUntil(Function() _mx.WatchDog.strVal = "1"))
         Assert.Empty(_errors)
-        Dim words = Memory()
-        Assert.Equal({"65", "66", "49", "50", "0"}, {words("Write100"), words("Write101"), words("Write102"), words("Write103"), words("Write104")})
-        Assert.Equal("123", words("Write112"))
-        Assert.Equal("4", words("Write113"))
-        Assert.Equal("40000", words("Write114"))
-        Assert.Equal("1", words("Write115"))
-        Assert.Equal({"120", "121", "122", "0"}, {words("Write116"), words("Write117"), words("Write118"), words("Write119")})
-        Assert.Equal("355", words("Write128"))
-        Assert.Equal("252", words("Write129"))
-        Assert.Equal("0", words("Write130"))
-        Assert.Equal("0", words("Write131"))
-        Assert.Equal("1", words("Write132"))
+        AssertScaledReadings(Function(number) "Write" & number, "40000", "0")
     End Sub
 
     <Fact>
