@@ -120,13 +120,17 @@ Public Class PlcTests
 
     <Fact>
     Public Sub ReadingThePlcCannotTakeIsReportedWithItsIndex()
+        ' Thirteen characters do not fit the protocol ID's twelve words.
         _plc.ProtocolID.strVal = "THIRTEEN-CHAR"
         _mx.ProtocolID.strVal = "THIRTEEN-CHAR"
+        Dim plcError As String = Nothing, mxError As String = Nothing
+        AddHandler _plc.PlcError, Sub() plcError = _plc.ErrorMessage
+        AddHandler _mx.ComError, Sub() mxError = _mx.ErrorMessage
         Assert.True(_plc.ConnectPLC())
         Assert.Equal(0, _mx.comOpne())
-        Assert.True(PumpUntil(Function() _errors.Count >= 2))
-        Assert.Contains(_errors, Function(message) message.EndsWith(":index = 0"))
-        Assert.All(_errors, Sub(message) Assert.EndsWith("index = 0", message))
+        Assert.True(PumpUntil(Function() plcError IsNot Nothing AndAlso mxError IsNot Nothing))
+        Assert.EndsWith(":index = 0", plcError)
+        Assert.EndsWith(":index = 0", mxError)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
