@@ -37,6 +37,7 @@ Partial Public Class frmMain
                 MessageBox.Show(msg3, "再起動確認")
                 ' The new key is only acted on after the restart, so the application is restarted
                 ' right after the key is stored.
+                SaveData()
                 Application.Restart()
             End If
         ElseIf (e.Control And e.Alt And e.KeyCode = Keys.D) Then
@@ -327,6 +328,7 @@ Partial Public Class frmMain
             If comSystemTemp <> _g_Option.comSystem Then
                 Dim msg3 As String = "システムを再起動します。"
                 MessageBox.Show(msg3, "再起動確認")
+                SaveData()
                 Application.Restart()
             End If
         End If
