@@ -47,26 +47,28 @@ Public Class LoggingTests
     End Sub
 
     <Fact>
-    Public Sub PressureThatIsNoNumberFailsTheSaveAndClearsTheRows()
+    Public Sub PressureThatIsNoNumberFailsTheSaveAndKeepsTheRows()
         _log.Pressure = "--"
         _log.LogStart()
         _log.LogEnd()
         Assert.False(_log.LogSave())
         Assert.False(String.IsNullOrEmpty(_log.ErrorMessage))
-        Assert.Equal(0, _log.LogCount)
+        Assert.Equal(2, _log.LogCount)
+        ' The next session starts with its own rows only.
+        _log.LogStart()
+        Assert.Equal(1, _log.LogCount)
     End Sub
 
     <Fact>
     Public Sub SamplingPast3600RowsRaisesLogError()
         Dim errors As Integer = 0
         AddHandler _log.LogError, Sub() errors += 1
-        For i As Integer = 1 To 3601
-            _log.LogStart()
-        Next
-        Assert.Equal(0, errors)
         _log.LogStart()
+        _log.LogData.AddRange(Enumerable.Repeat(_log.LogData(0), 3599))
+        ' The timer's tick still adds the row after 3600, and raises LogError on the one after.
+        Assert.True(PumpUntil(Function() errors = 1))
+        Assert.Equal(3601, _log.LogCount)
         _log.LogEnd()
-        Assert.Equal(1, errors)
         Assert.Equal(3601, _log.LogCount)
     End Sub
 End Class

@@ -133,6 +133,8 @@ Public Class clsLogging
     End Sub
 
     Public Sub LogStart()
+        ' Rows left by a failed save belong to the session before, so a new session starts empty.
+        _LogData.Clear()
         ' The first row is taken at once so it matches the start of logging rather than one second
         ' later.
         AddLog()
@@ -191,11 +193,10 @@ Public Class clsLogging
             'ファイルクローズ
             FileClose(_SaveFileNumber)
         End Try
-        ' This runs after the Try either way, so the list is cleared whether or not the save
-        ' succeeded.
+        ' The list is cleared only after a successful save, so a failed save can be tried again.
         Cursor.Current = oldCursor
         '格納場所を空にしておく
-        _LogData.Clear()
+        If _Result Then _LogData.Clear()
         Return _Result
 
     End Function
