@@ -65,6 +65,20 @@ Public Class PlcTests
         Assert.Empty(_errors)
         ' Over 32767 the tank volume keeps its unsigned pattern: 40000 is -25536 as a word.
         AssertScaledReadings(Function(number) "13:" & number, "-25536", "1")
+        ' A shorter protocol ID leaves none of the longer one behind.
+        _plc.ProtocolID.strVal = "X"
+        Assert.True(PumpUntil(Function() Memory()("13:100") = "88"))
+        Assert.Equal({"0", "0", "0"}, {"13:101", "13:102", "13:103"}.Select(Function(key) Memory()(key)))
+    End Sub
+
+    <Fact>
+    Public Sub DisconnectStopsTheScan()
+        Assert.True(_plc.ConnectPLC())
+        Assert.True(PumpUntil(Function() _plc.WatchDog.strVal = "1"))
+        Assert.True(_plc.DisConnectPLC())
+        Assert.False(_plc.Connect)
+        PumpUntil(Function() False, 400)
+        Assert.Equal("1", _plc.WatchDog.strVal)
     End Sub
 
     <Fact>

@@ -387,6 +387,10 @@ Public Class clsMxComp
         Dim ret As Integer = 0
         Try
             ret = _com.Close()
+            If ret = 0 Then
+                _Connect = False
+                _timer.Enabled = False
+            End If
         Catch ex As Exception
             _ErrorMessage = "MX Componentがクローズできませんでした。" & "ER=" & ex.Message
             ret = -1

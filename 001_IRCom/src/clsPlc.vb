@@ -266,7 +266,7 @@ Public Class clsPlc
 
     End Function
     ''' <summary>
-    ''' Only closes the channel. ErrorMessage is set if mdClose returns non-zero.
+    ''' Closes the channel and stops the scan timer. ErrorMessage is set if mdClose returns non-zero.
     ''' </summary>
     Public Function DisConnectPLC() As Boolean
         Dim Result As Short
@@ -277,6 +277,8 @@ Public Class clsPlc
             Return False
         Else
             _ErrorMessage = ""
+            _Connect = False
+            _timer.Enabled = False
             Return True
         End If
     End Function
@@ -312,6 +314,10 @@ Public Class clsPlc
                     ' Code page 932 bytes are stored one per Int16 word, not packed two to a word.
                     ' A string longer than size words throws here.
                     Dim sdata() As Byte = System.Text.Encoding.GetEncoding(932).GetBytes(_ProtocolID.strVal)
+                    ' Cleared first, so a shorter ID leaves no trailing characters from the one before.
+                    For i As Integer = 0 To _ProtocolID.wdata.Length - 1
+                        _ProtocolID.wdata(i) = 0
+                    Next
                     For i As Integer = 0 To sdata.Length - 1
                         _ProtocolID.wdata(i) = sdata(i)
                     Next
