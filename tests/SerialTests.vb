@@ -33,6 +33,8 @@ Public Class SerialTests
         Assert.Equal("xyz", _serial.OptionData)
         Assert.True(_serial.Connect)
         Assert.Equal(1, _changes)
+        Assert.True(_serial.ComClose())
+        Assert.False(_serial.Connect)
     End Sub
 
     <Fact>

@@ -77,8 +77,9 @@ Public Class clsCRC
 
         ' Trims up to two more bytes until the data ends with '|' (0x7C), because escapes can
         ' lengthen the trailer by two. Example: "...|", 7D, 5D, 7D, E0 loses 7D E0 in the copy,
-        ' then 5D and 7D here, so the CRC covers everything through the '|'.
-        If _ByteRemoveCRC(_ByteRemoveCRC.Length - 1) <> &H7C Then
+        ' then 5D and 7D here, so the CRC covers everything through the '|'. An escaped low byte
+        ' (7D second to last) always leaves its high byte to trim, even when that byte is 0x7C.
+        If _ByteRemoveCRC(_ByteRemoveCRC.Length - 1) <> &H7C Or _b(_b.Length - 2) = &H7D Then
             '/|が無しの場合
 
             'データ末尾のCRC分を除外する

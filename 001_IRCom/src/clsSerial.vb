@@ -312,6 +312,7 @@ Public Class clsSerial
             If _serialPort.IsOpen Then
                 _serialPort.Close()
             End If
+            _Connect = False
             Return True
         Catch ex As Exception
             _ErrorMessage = ex.Message
