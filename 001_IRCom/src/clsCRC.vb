@@ -79,14 +79,14 @@ Public Class clsCRC
         ' lengthen the trailer by two. Example: "...|", 7D, 5D, 7D, E0 loses 7D E0 in the copy,
         ' then 5D and 7D here, so the CRC covers everything through the '|'. An escaped low byte
         ' (7D second to last) always leaves its high byte to trim, even when that byte is 0x7C.
-        If _ByteRemoveCRC(_ByteRemoveCRC.Length - 1) <> &H7C Or _b(_b.Length - 2) = &H7D Then
+        If _ByteRemoveCRC(_ByteRemoveCRC.Length - 1) <> c_7C Or _b(_b.Length - 2) = c_CE Then
             '/|が無しの場合
 
             'データ末尾のCRC分を除外する
             ReDim Preserve _ByteRemoveCRC(_ByteRemoveCRC.Length - 2)
 
             '末尾が|でなければ除外
-            If _ByteRemoveCRC(_ByteRemoveCRC.Length - 1) <> &H7C Then
+            If _ByteRemoveCRC(_ByteRemoveCRC.Length - 1) <> c_7C Then
                 'データ末尾のCRC分を除外する
                 ReDim Preserve _ByteRemoveCRC(_ByteRemoveCRC.Length - 2)
             End If
@@ -100,12 +100,12 @@ Public Class clsCRC
         _ComCRC(1) = _CRC And &HFF
         _CRCString = "[" & Hex(_ComCRC(0)) & "][" & Hex(_ComCRC(1)) & "]"
         '末尾データと比較し、一致すれば有効とする
-        If _ComCRC(0) = &HFF Or _ComCRC(0) = &HC0 Or _ComCRC(0) = &HC1 Or _ComCRC(0) = &H7D Then
+        If _ComCRC(0) = c_XBOF Or _ComCRC(0) = c_BOF Or _ComCRC(0) = c_EOF Or _ComCRC(0) = c_CE Then
             ' Both bytes are escaped, so the last four bytes must be 7D, high XOR 20, 7D, low XOR
             ' 20.
-            If _ComCRC(1) = &HFF Or _ComCRC(1) = &HC0 Or _ComCRC(1) = &HC1 Or _ComCRC(1) = &H7D Then
-                If _b(_b.Length - 4) = &H7D And _b(_b.Length - 3) = (_ComCRC(0) Xor &H20) _
-                    And _b(_b.Length - 2) = &H7D And _b(_b.Length - 1) = (_ComCRC(1) Xor &H20) Then
+            If _ComCRC(1) = c_XBOF Or _ComCRC(1) = c_BOF Or _ComCRC(1) = c_EOF Or _ComCRC(1) = c_CE Then
+                If _b(_b.Length - 4) = c_CE And _b(_b.Length - 3) = (_ComCRC(0) Xor &H20) _
+                    And _b(_b.Length - 2) = c_CE And _b(_b.Length - 1) = (_ComCRC(1) Xor &H20) Then
 
                     Return True
                 Else
@@ -113,7 +113,7 @@ Public Class clsCRC
                 End If
             Else
                 ' Only the high byte is escaped: 7D, high XOR 20, then the plain low byte.
-                If _b(_b.Length - 3) = &H7D And _b(_b.Length - 2) = (_ComCRC(0) Xor &H20) _
+                If _b(_b.Length - 3) = c_CE And _b(_b.Length - 2) = (_ComCRC(0) Xor &H20) _
                   And _b(_b.Length - 1) = _ComCRC(1) Then
 
                     Return True
@@ -123,9 +123,9 @@ Public Class clsCRC
             End If
         End If
         ' Only the low byte is escaped: the plain high byte, then 7D, low XOR 20.
-        If _ComCRC(1) = &HFF Or _ComCRC(1) = &HC0 Or _ComCRC(1) = &HC1 Or _ComCRC(1) = &H7D Then
+        If _ComCRC(1) = c_XBOF Or _ComCRC(1) = c_BOF Or _ComCRC(1) = c_EOF Or _ComCRC(1) = c_CE Then
             If _b(_b.Length - 3) = _ComCRC(0) _
-                And _b(_b.Length - 2) = &H7D And _b(_b.Length - 1) = (_ComCRC(1) Xor &H20) Then
+                And _b(_b.Length - 2) = c_CE And _b(_b.Length - 1) = (_ComCRC(1) Xor &H20) Then
 
                 Return True
             Else

@@ -129,7 +129,7 @@ Public Class clsLogging
         AddHandler _timer.Tick, AddressOf Timer_Tick
 
         ' One sample per second, so the 3600-row cap is about an hour.
-        _timer.Interval = 1000
+        _timer.Interval = cLoggingTimer
     End Sub
 
     Public Sub LogStart()
@@ -144,7 +144,7 @@ Public Class clsLogging
         _timer.Enabled = False
         ' AddLog still adds while the count is 3600, so the list can reach 3601 rows. The closing
         ' row is skipped from 3600 rows on.
-        If _LogData.Count < 3600 Then
+        If _LogData.Count < cLogOver Then
             AddLog()
         End If
     End Sub
@@ -182,7 +182,7 @@ Public Class clsLogging
                 ' False and leaves the rows already written in the file.
                 Print(_SaveFileNumber, Format(CDbl(_LogData.Item(i).Pressure), "0.0") & ",")
                 ' Subtracts 273, so a stored "298.5" is written as 25.5.
-                PrintLine(_SaveFileNumber, Format(_LogData.Item(i).Temperature - 273, "0.0"))
+                PrintLine(_SaveFileNumber, Format(_LogData.Item(i).Temperature - cTempF, "0.0"))
             Next
             _Result = True
 
@@ -238,7 +238,7 @@ Public Class clsLogging
     ''' <remarks></remarks>
     Private Sub AddLog()
         'PCDataに新データを追加する。
-        If _LogData.Count > 3600 Then
+        If _LogData.Count > cLogOver Then
             ' Reached on the tick after the list passes 3600 rows. That sample is dropped,
             ' LogError is raised and the timer stops.
             _ErrorMessage = "ロギングデータがオーバーフローしました。"

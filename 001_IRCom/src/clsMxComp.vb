@@ -578,7 +578,7 @@ Public Class clsMxComp
                     If IsNumeric(_Temperature.strVal) Then
                         ' Sent as (value − 273) × 10. For example, "298" gives 250. Text that is
                         ' not numeric writes nothing.
-                        wdata(0) = CInt((CDbl(_Temperature.strVal) - 273) * 10)
+                        wdata(0) = CInt((CDbl(_Temperature.strVal) - cTempF) * 10)
 
                         ret = _com.WriteDeviceBlock(_Temperature.szLabel, _Temperature.size, wdata)
 

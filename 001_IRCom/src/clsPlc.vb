@@ -437,7 +437,7 @@ Public Class clsPlc
                     If IsNumeric(_Temperature.strVal) Then
                         ' Kelvin text is turned into tenths of a degree above 273, e.g. "298"
                         ' becomes 250.
-                        _Temperature.wdata(0) = (CDbl(_Temperature.strVal) - 273) * 10
+                        _Temperature.wdata(0) = (CDbl(_Temperature.strVal) - cTempF) * 10
                         result = mdSend(_mel_Path, _mel_Stno, _Temperature.devTyp, _Temperature.devno, _Temperature.size * 2, _Temperature.wdata(0))
                         If result <> 0 Then
                             _ErrorMessage = "温度が書込できませんでした。ER=" & result.ToString

@@ -375,14 +375,14 @@ Public Class clsSerial
                 IsCRCError = False
                 FramFlag = CByte(_serialPort.ReadByte)
                 Select Case FramFlag
-                    Case &HC0
+                    Case c_BOF
                         ReDim RecvByte(0)
                         RecvBuff = ""
 
                         _ReceveTime = Now
                         _HexDump = _HexDump & Hex(FramFlag).PadLeft(2, "0") & ","
                         Exit Select
-                    Case &HC1
+                    Case c_EOF
                         ' Bytes already buffered after the end flag are thrown away.
                         _serialPort.DiscardInBuffer()
                         If Not IsNothing(RecvByte) Then
@@ -449,7 +449,7 @@ Public Class clsSerial
                             _HexDump = _HexDump & Hex(FramFlag).PadLeft(2, "0") & ","
                         End If
 
-                        If FramFlag = &HFF Then
+                        If FramFlag = c_XBOF Then
                             SeqXBOFCount = SeqXBOFCount + 1
                         Else
                             SeqXBOFCount = 0

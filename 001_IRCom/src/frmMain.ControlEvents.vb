@@ -67,7 +67,7 @@ Partial Public Class frmMain
         ' The scan interval goes only to the back end chosen by comSystem (0 for _g_PLC, otherwise
         ' _g_MxComp). The other back end keeps its old value until comSystem changes.
         If IsNumeric(txtScanInterval.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.ScanInterval = Val(txtScanInterval.Text)
             Else
                 _g_MxComp.ScanInterval = Val(txtScanInterval.Text)
@@ -88,7 +88,7 @@ Partial Public Class frmMain
         ' Addresses must pass IsNumeric. The text is assigned as it stands and converted by the
         ' receiving property.
         If IsNumeric(txtAdrStart.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.StartAddress = txtAdrStart.Text
             Else
                 _g_MxComp.StartAddress = txtAdrStart.Text
@@ -102,7 +102,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub txtAdrProtocolID_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdrProtocolID.Leave
         If IsNumeric(txtAdrProtocolID.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.ProtocolID.devno = txtAdrProtocolID.Text
             Else
                 _g_MxComp.ProtocolID.devno = txtAdrProtocolID.Text
@@ -120,7 +120,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub txtAdrSoftVer_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdrSoftVer.Leave
         If IsNumeric(txtAdrSoftVer.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.SoftVersion.devno = txtAdrSoftVer.Text
             Else
                 _g_MxComp.SoftVersion.devno = txtAdrSoftVer.Text
@@ -135,7 +135,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub txtAdrReceptacleType_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdrReceptacleType.Leave
         If IsNumeric(txtAdrReceptacleType.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.ReceptacleType.devno = txtAdrReceptacleType.Text
             Else
                 _g_MxComp.ReceptacleType.devno = txtAdrReceptacleType.Text
@@ -150,7 +150,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub txtAdrFillCommand_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdrFillCommand.Leave
         If IsNumeric(txtAdrFillCommand.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.FillCommand.devno = txtAdrFillCommand.Text
             Else
                 _g_MxComp.FillCommand.devno = txtAdrFillCommand.Text
@@ -165,7 +165,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub txtAdrTankVolume_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdrTankVolume.Leave
         If IsNumeric(txtAdrTankVolume.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.TankVolume.devno = txtAdrTankVolume.Text
             Else
                 _g_MxComp.TankVolume.devno = txtAdrTankVolume.Text
@@ -181,7 +181,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub txtAdrPressure_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdrPressure.Leave
         If IsNumeric(txtAdrPressure.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.Pressure.devno = txtAdrPressure.Text
             Else
                 _g_MxComp.Pressure.devno = txtAdrPressure.Text
@@ -197,7 +197,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub txtAdrTemperature_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdrTemperature.Leave
         If IsNumeric(txtAdrTemperature.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.Temperature.devno = txtAdrTemperature.Text
             Else
                 _g_MxComp.Temperature.devno = txtAdrTemperature.Text
@@ -214,7 +214,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub txtAdrWatchDog_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdrWatchDog.Leave
         If IsNumeric(txtAdrWatchDog.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.WatchDog.devno = txtAdrWatchDog.Text
             Else
                 _g_MxComp.WatchDog.devno = txtAdrWatchDog.Text
@@ -229,7 +229,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub txtAdrError_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdrError.Leave
         If IsNumeric(txtAdrError.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.ErrorFlag.devno = txtAdrError.Text
             Else
                 _g_MxComp.ErrorFlag.devno = txtAdrError.Text
@@ -244,7 +244,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub txtAdrOptionData_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdrOptionData.Leave
         If IsNumeric(txtAdrOptionData.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.OptionData.devno = txtAdrOptionData.Text
             Else
                 _g_MxComp.OptionData.devno = txtAdrOptionData.Text
@@ -259,7 +259,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub txtAdrConnect_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdrConnect.Leave
         If IsNumeric(txtAdrConnect.Text) Then
-            If _g_Option.comSystem = 0 Then
+            If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
                 _g_PLC.ComConnect.devno = txtAdrConnect.Text
             Else
                 _g_MxComp.ComConnect.devno = txtAdrConnect.Text
@@ -299,12 +299,12 @@ Partial Public Class frmMain
         End If
         mydialog.numLogicalNumber.Value = _g_Option.logicalNumber
         Select Case _g_Option.comSystem
-            Case 0
+            Case clsOption.enumcomSystem.WinCPU
                 mydialog.rdbWinCPU.Checked = True
                 ' The logical number applies only to MX Component (comSystem 1), so it is disabled
                 ' for the WinCPU link (comSystem 0).
                 mydialog.numLogicalNumber.Enabled = False
-            Case 1
+            Case clsOption.enumcomSystem.MXComponent
                 mydialog.rdbMxComp.Checked = True
                 mydialog.numLogicalNumber.Enabled = True
         End Select
@@ -321,8 +321,8 @@ Partial Public Class frmMain
             _g_Option.logicalNumber = mydialog.numLogicalNumber.Value
             ' comSystem defaults to 0 (WinCPU) unless the MX Component button is checked, so it
             ' can only ever be 0 or 1 from here.
-            _g_Option.comSystem = 0
-            If mydialog.rdbMxComp.Checked Then _g_Option.comSystem = 1
+            _g_Option.comSystem = clsOption.enumcomSystem.WinCPU
+            If mydialog.rdbMxComp.Checked Then _g_Option.comSystem = clsOption.enumcomSystem.MXComponent
             ' Only a change of communication system restarts the application. Changes to the log
             ' settings and logical number are stored without a restart.
             If comSystemTemp <> _g_Option.comSystem Then
@@ -354,7 +354,7 @@ Partial Public Class frmMain
         End If
 
         '測定値関連
-        If _g_Option.comSystem = 0 Then
+        If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
             ' The display is only written when the value differs, so the seven-segment control is
             ' not redrawn on every tick.
             If CDbl(segMeasuredValue.Value) <> _g_PLC.MeasuredValue Then
@@ -368,7 +368,7 @@ Partial Public Class frmMain
 
 
         'WatchDog値関連
-        If _g_Option.comSystem = 0 Then
+        If _g_Option.comSystem = clsOption.enumcomSystem.WinCPU Then
             ' The watchdog string is shown from whichever back end comSystem selects.
             If segWatchDog.Value <> _g_PLC.WatchDog.strVal Then
                 segWatchDog.Value = _g_PLC.WatchDog.strVal

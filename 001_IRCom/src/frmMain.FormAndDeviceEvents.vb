@@ -480,7 +480,7 @@ Partial Public Class frmMain
                 ' Kelvin to Celsius with 273, so "293.2" shows "20.2". If the value is not
                 ' numeric, CDbl throws and the temperature is not passed to the PLC or the log for
                 ' this frame.
-                segTemp.Value = (CDbl(_g_Serial.Temperature) - 273).ToString("0.0")
+                segTemp.Value = (CDbl(_g_Serial.Temperature) - cTempF).ToString("0.0")
             End If
             _g_PLC.Temperature.strVal = _g_Serial.Temperature   'PLC書込み用にそのまま格納
             _g_MxComp.Temperature.strVal = _g_Serial.Temperature   'PLC書込み用にそのまま格納
