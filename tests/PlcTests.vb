@@ -85,7 +85,7 @@ Public Class PlcTests
     Public Sub MxComponentWritesTheScaledReadings()
         _mx.ComConnect.strVal = "1"
         _mx.clearVal()
-        Assert.Equal(0, _mx.comOpne())
+        Assert.Equal(0, _mx.comOpen())
         Assert.True(PumpUntil(Function() _mx.WatchDog.strVal = "1"))
         Assert.Empty(_errors)
         AssertScaledReadings(Function(number) "Write" & number, "40000", "0")
@@ -122,7 +122,7 @@ Public Class PlcTests
     Public Sub MxStartFlagRaisesChangeStatus()
         Dim changes As Integer = 0
         AddHandler _mx.ChangeStatus, Sub() changes += 1
-        Assert.Equal(0, _mx.comOpne())
+        Assert.Equal(0, _mx.comOpen())
         SetMemory("Read200", "1")
         Assert.True(PumpUntil(Function() changes = 1))
         Assert.True(_mx.LoggingStatus)
@@ -141,7 +141,7 @@ Public Class PlcTests
         AddHandler _plc.PlcError, Sub() plcError = _plc.ErrorMessage
         AddHandler _mx.ComError, Sub() mxError = _mx.ErrorMessage
         Assert.True(_plc.ConnectPLC())
-        Assert.Equal(0, _mx.comOpne())
+        Assert.Equal(0, _mx.comOpen())
         Assert.True(PumpUntil(Function() plcError IsNot Nothing AndAlso mxError IsNot Nothing))
         Assert.EndsWith(":index = 0", plcError)
         Assert.EndsWith(":index = 0", mxError)

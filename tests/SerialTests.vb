@@ -11,7 +11,7 @@ Public Class SerialTests
 
     Public Sub New()
         _serial.ComPort = _link.ProgramEnd
-        _serial.NoneCRC = True
+        _serial.CRCCheck = True
         _serial.ComErrorFlag = True
         AddHandler _serial.ReceveEnd, Sub() _received += 1
         AddHandler _serial.ChangeConnect, Sub() _changes += 1

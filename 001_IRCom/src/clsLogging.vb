@@ -154,7 +154,7 @@ Public Class clsLogging
         Dim _Result As Boolean
 
         'ファイル名生成
-        _SaveFilePath = MaketLogFilePath()
+        _SaveFilePath = MakeLogFilePath()
         ' FreeFile gives an unused file number. Output mode creates or truncates the file.
         _SaveFileNumber = FreeFile()
 
@@ -205,24 +205,24 @@ Public Class clsLogging
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function MaketLogFilePath() As String
-        Dim myDocPath As String
+    Private Function MakeLogFilePath() As String
+        Dim csvPath As String
         'デスクトップフォルダパスを取得
-        myDocPath = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "Csv")
+        csvPath = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "Csv")
 
         'Csvフォルダ生成
-        myDocPath = IO.Path.Combine(myDocPath, Format(Now, "yyyy年MM月"))
+        csvPath = IO.Path.Combine(csvPath, Format(Now, "yyyy年MM月"))
         ' CreateDirectory also makes the Csv folder if it is missing.
-        If My.Computer.FileSystem.DirectoryExists(myDocPath) = False Then
-            My.Computer.FileSystem.CreateDirectory(myDocPath)
+        If My.Computer.FileSystem.DirectoryExists(csvPath) = False Then
+            My.Computer.FileSystem.CreateDirectory(csvPath)
         End If
-        myDocPath = IO.Path.Combine(myDocPath, Format(Now, "yyyyMMdd") & "-")
+        csvPath = IO.Path.Combine(csvPath, Format(Now, "yyyyMMdd") & "-")
         Dim SearchFilePath As String = ""
 
         ' Files are named yyyyMMdd-NNN.csv, and the lowest unused NNN from 001 is taken. If 001 to
         ' 999 all exist, the 999 path is returned and opening it for Output overwrites it.
         For i As Integer = 1 To 999
-            SearchFilePath = myDocPath & CStr(i).PadLeft(3, "0") & ".csv"
+            SearchFilePath = csvPath & CStr(i).PadLeft(3, "0") & ".csv"
             If My.Computer.FileSystem.FileExists(SearchFilePath) = False Then
                 Exit For
             End If

@@ -325,7 +325,7 @@ Public Class clsMxComp
     End Property
 
     Public Sub New()
-        ' The handler is wired here, but the timer stays disabled until comOpne succeeds.
+        ' The handler is wired here, but the timer stays disabled until comOpen succeeds.
         AddHandler _timer.Tick, AddressOf _timer_Tick
     End Sub
 
@@ -352,10 +352,10 @@ Public Class clsMxComp
     ''' </summary>
     ''' <returns>成功は　0:失敗は　0以外</returns>
     ''' <remarks>プログラムの最後に```comClose```を実行してください</remarks>
-    Public Function comOpne() As Integer
+    Public Function comOpen() As Integer
         Dim ret As Integer = 0
         Try
-            ' logicalNumber must be set before calling comOpne. The timer starts only when Open
+            ' logicalNumber must be set before calling comOpen. The timer starts only when Open
             ' returns 0.
             _com.ActLogicalStationNumber = _logicalNumber
 

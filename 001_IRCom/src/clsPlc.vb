@@ -291,7 +291,7 @@ Public Class clsPlc
         Dim result As Short
         Dim result2 As Short
         _timer.Enabled = False
-        Dim senddata(256) As Int16
+        Dim readdata(256) As Int16
         Dim iv As Double
         Dim index As Integer = 0
         ' MeasuredValue is the real time in ms from the start of the last tick to the start of
@@ -521,14 +521,14 @@ Public Class clsPlc
             End If
             index = 12
             If _Connect Then
-                ' Reads one word (2 bytes) of the start flag into senddata(0). Any non-zero value
+                ' Reads one word (2 bytes) of the start flag into readdata(0). Any non-zero value
                 ' means logging is on.
-                result2 = mdReceive(_mel_Path, _mel_Stno, _StartDev, _StartAddress, 2, senddata(0))
+                result2 = mdReceive(_mel_Path, _mel_Stno, _StartDev, _StartAddress, 2, readdata(0))
                 If result2 <> 0 Then
                     _ErrorMessage = "開始フラグが読込できませんでした。ER=" & result2.ToString
                     RaiseEvent PlcError(Me, New System.EventArgs)
                 Else
-                    If senddata(0) = 0 Then
+                    If readdata(0) = 0 Then
                         _LoggingStatus = False
                     Else
                         _LoggingStatus = True

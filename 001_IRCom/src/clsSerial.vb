@@ -182,12 +182,12 @@ Public Class clsSerial
     End Property
     Private _Connect As Boolean = False
 
-    WriteOnly Property NoneCRC As Boolean
+    WriteOnly Property CRCCheck As Boolean
         Set(value As Boolean)
-            _NoneCRC = value
+            _CRCCheck = value
         End Set
     End Property
-    Private _NoneCRC As Boolean = True
+    Private _CRCCheck As Boolean = True
 
     WriteOnly Property ComErrorFlag As Boolean
         Set(value As Boolean)
@@ -387,9 +387,9 @@ Public Class clsSerial
                         _serialPort.DiscardInBuffer()
                         If Not IsNothing(RecvByte) Then
                             _HexDump = _HexDump & Hex(FramFlag).PadLeft(2, "0") & ","
-                            ' The CRC is checked only while _NoneCRC is True, which is the
+                            ' The CRC is checked only while _CRCCheck is True, which is the
                             ' default. Otherwise every framed message is accepted.
-                            If _NoneCRC Then
+                            If _CRCCheck Then
                                 If Not IsNothing(RecvByte) Then
                                     ' RecvByte always holds one spare slot after the last data
                                     ' byte, so cutting it leaves only the received bytes. With
@@ -484,27 +484,27 @@ Public Class clsSerial
         If RecvDatas.Length = 0 Then : Exit Sub : End If
 
         Dim DataItem As String
-        Dim option1 As String
+        Dim DataKey As String
         _OptionData = ""
         For Each DataItem In RecvDatas
             If DataItem.Length > 3 Then
-                option1 = DataItem.Substring(0, 3)
-                If option1 = "ID=" Then
+                DataKey = DataItem.Substring(0, 3)
+                If DataKey = "ID=" Then
                     _ProtocolID = DataItem.Substring(3, DataItem.Length - 3)
                     _ProtocolID = _ProtocolID.Replace(" ", "")
-                ElseIf option1 = "VN=" Then
+                ElseIf DataKey = "VN=" Then
                     _SoftVer = DataItem.Substring(3, DataItem.Length - 3)
-                ElseIf option1 = "RT=" Then
+                ElseIf DataKey = "RT=" Then
                     _ReceptacleType = DataItem.Substring(3, DataItem.Length - 3)
-                ElseIf option1 = "TV=" Then
+                ElseIf DataKey = "TV=" Then
                     _TankVolume = DataItem.Substring(3, DataItem.Length - 3)
-                ElseIf option1 = "FC=" Then
+                ElseIf DataKey = "FC=" Then
                     _FillCommand = DataItem.Substring(3, DataItem.Length - 3)
-                ElseIf option1 = "MP=" Then
+                ElseIf DataKey = "MP=" Then
                     _Pressure = DataItem.Substring(3, DataItem.Length - 3)
-                ElseIf option1 = "MT=" Then
+                ElseIf DataKey = "MT=" Then
                     _Temperature = DataItem.Substring(3, DataItem.Length - 3)
-                ElseIf option1 = "OD=" Then
+                ElseIf DataKey = "OD=" Then
                     _OptionData = DataItem.Substring(3, DataItem.Length - 3)
                 End If
             End If

@@ -14,8 +14,8 @@ Partial Public Class frmMain
     End Sub
 
     'No CRC Modeステータスをセッティング
-    Private Sub chkNoCRC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNoCRC.CheckedChanged
-        _g_Serial.NoneCRC = chkNoCRC.Checked
+    Private Sub chkCRC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkCRC.CheckedChanged
+        _g_Serial.CRCCheck = chkCRC.Checked
     End Sub
 
     'Transmission Error Modeステータスをセッティング

@@ -97,7 +97,7 @@ Partial Public Class frmMain
         End If
 
         'Option-------------------------------------------------------------------------------------
-        _g_Serial.NoneCRC = chkNoCRC.Checked
+        _g_Serial.CRCCheck = chkCRC.Checked
         ' The options are taken from the check boxes after the port is already open.
         _g_Serial.ComErrorFlag = chkComError.Checked
 
@@ -210,14 +210,14 @@ Partial Public Class frmMain
             'ComConnect--------------------------------------------------------------------------------
             txtAdrConnect.Text = _g_MxComp.ComConnect.devno
 
-            ' The logical number comes from clsOption.xml and is set before comOpne.
+            ' The logical number comes from clsOption.xml and is set before comOpen.
             _g_MxComp.logicalNumber = _g_Option.logicalNumber
             _g_MxComp.clearVal()
 
             'plc Connection
 
             'Open---------------------------------------------------------------------------------------
-            Dim _ret As Integer = _g_MxComp.comOpne()
+            Dim _ret As Integer = _g_MxComp.comOpen()
             ' 0 means success; any other return is an error code shown as eight hex digits, so 255
             ' prints as "0x000000ff[Hex]".
             If _ret = 0 Then
@@ -399,7 +399,7 @@ Partial Public Class frmMain
     ''' Raised after each received frame. The display is updated first, then the error flag is
     ''' recomputed.
     ''' </summary>
-    Private Sub Serial_RevevEnd(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _g_Serial.ReceveEnd
+    Private Sub Serial_ReceveEnd(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _g_Serial.ReceveEnd
 
         'Receve data
         lblRevData.Text = _g_Serial.ReceveString

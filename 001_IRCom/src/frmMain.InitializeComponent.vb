@@ -14,7 +14,7 @@ Partial Public Class frmMain
         Me.chkComError = New System.Windows.Forms.CheckBox
         Me.lblRevData = New System.Windows.Forms.Label
         Me.lampStart = New Led.Lamp
-        Me.chkNoCRC = New System.Windows.Forms.CheckBox
+        Me.chkCRC = New System.Windows.Forms.CheckBox
         Me.Label27 = New System.Windows.Forms.Label
         Me.Label25 = New System.Windows.Forms.Label
         Me.chkReceveData = New System.Windows.Forms.CheckBox
@@ -87,7 +87,7 @@ Partial Public Class frmMain
         Me.lblValFillCommand = New System.Windows.Forms.Label
         Me.lblFillCommand = New System.Windows.Forms.Label
         Me.lblValTankVolume = New System.Windows.Forms.Label
-        Me.lblTankColume = New System.Windows.Forms.Label
+        Me.lblTankVolume = New System.Windows.Forms.Label
         Me.lblValReceptacleType = New System.Windows.Forms.Label
         Me.lblReceptacleType = New System.Windows.Forms.Label
         Me.lblValSoftVer = New System.Windows.Forms.Label
@@ -145,7 +145,7 @@ Partial Public Class frmMain
         Me.SplitContainer1.Panel2.Controls.Add(Me.lblValFillCommand)
         Me.SplitContainer1.Panel2.Controls.Add(Me.lblFillCommand)
         Me.SplitContainer1.Panel2.Controls.Add(Me.lblValTankVolume)
-        Me.SplitContainer1.Panel2.Controls.Add(Me.lblTankColume)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.lblTankVolume)
         Me.SplitContainer1.Panel2.Controls.Add(Me.lblValReceptacleType)
         Me.SplitContainer1.Panel2.Controls.Add(Me.lblReceptacleType)
         Me.SplitContainer1.Panel2.Controls.Add(Me.lblValSoftVer)
@@ -172,7 +172,7 @@ Partial Public Class frmMain
         Me.SplitContainer2.Panel1.Controls.Add(Me.chkComError)
         Me.SplitContainer2.Panel1.Controls.Add(Me.lblRevData)
         Me.SplitContainer2.Panel1.Controls.Add(Me.lampStart)
-        Me.SplitContainer2.Panel1.Controls.Add(Me.chkNoCRC)
+        Me.SplitContainer2.Panel1.Controls.Add(Me.chkCRC)
         Me.SplitContainer2.Panel1.Controls.Add(Me.segWatchDog)
         Me.SplitContainer2.Panel1.Controls.Add(Me.segMeasuredValue)
         Me.SplitContainer2.Panel1.Controls.Add(Me.segLogCount)
@@ -242,18 +242,18 @@ Partial Public Class frmMain
         Me.lampStart.Size = New System.Drawing.Size(20, 20)
         Me.lampStart.TabIndex = 186
         '
-        'chkNoCRC
+        'chkCRC
         '
-        Me.chkNoCRC.AutoSize = True
-        Me.chkNoCRC.Checked = True
-        Me.chkNoCRC.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkNoCRC.ForeColor = System.Drawing.Color.White
-        Me.chkNoCRC.Location = New System.Drawing.Point(83, 81)
-        Me.chkNoCRC.Name = "chkNoCRC"
-        Me.chkNoCRC.Size = New System.Drawing.Size(48, 16)
-        Me.chkNoCRC.TabIndex = 185
-        Me.chkNoCRC.Text = "CRC"
-        Me.chkNoCRC.UseVisualStyleBackColor = True
+        Me.chkCRC.AutoSize = True
+        Me.chkCRC.Checked = True
+        Me.chkCRC.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkCRC.ForeColor = System.Drawing.Color.White
+        Me.chkCRC.Location = New System.Drawing.Point(83, 81)
+        Me.chkCRC.Name = "chkCRC"
+        Me.chkCRC.Size = New System.Drawing.Size(48, 16)
+        Me.chkCRC.TabIndex = 185
+        Me.chkCRC.Text = "CRC"
+        Me.chkCRC.UseVisualStyleBackColor = True
         '
         'Label27
         '
@@ -987,17 +987,17 @@ Partial Public Class frmMain
         Me.lblValTankVolume.TabIndex = 131
         Me.lblValTankVolume.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'lblTankColume
+        'lblTankVolume
         '
-        Me.lblTankColume.BackColor = System.Drawing.Color.DimGray
-        Me.lblTankColume.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.lblTankColume.ForeColor = System.Drawing.Color.White
-        Me.lblTankColume.Location = New System.Drawing.Point(20, 282)
-        Me.lblTankColume.Name = "lblTankColume"
-        Me.lblTankColume.Size = New System.Drawing.Size(96, 20)
-        Me.lblTankColume.TabIndex = 130
-        Me.lblTankColume.Text = "Tank Volume"
-        Me.lblTankColume.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lblTankVolume.BackColor = System.Drawing.Color.DimGray
+        Me.lblTankVolume.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblTankVolume.ForeColor = System.Drawing.Color.White
+        Me.lblTankVolume.Location = New System.Drawing.Point(20, 282)
+        Me.lblTankVolume.Name = "lblTankVolume"
+        Me.lblTankVolume.Size = New System.Drawing.Size(96, 20)
+        Me.lblTankVolume.TabIndex = 130
+        Me.lblTankVolume.Text = "Tank Volume"
+        Me.lblTankVolume.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'lblValReceptacleType
         '

@@ -8,7 +8,7 @@ Partial Class frmMain
     Friend WithEvents lblValFillCommand As System.Windows.Forms.Label
     Friend WithEvents lblFillCommand As System.Windows.Forms.Label
     Friend WithEvents lblValTankVolume As System.Windows.Forms.Label
-    Friend WithEvents lblTankColume As System.Windows.Forms.Label
+    Friend WithEvents lblTankVolume As System.Windows.Forms.Label
     Friend WithEvents lblValReceptacleType As System.Windows.Forms.Label
     Friend WithEvents lblReceptacleType As System.Windows.Forms.Label
     Friend WithEvents lblValSoftVer As System.Windows.Forms.Label

@@ -43,7 +43,7 @@ Partial Public Class frmMain
     Friend WithEvents segLogCount As DmitryBrant.CustomControls.SevenSegmentArray
     Friend WithEvents segMeasuredValue As DmitryBrant.CustomControls.SevenSegmentArray
     Friend WithEvents segWatchDog As DmitryBrant.CustomControls.SevenSegmentArray
-    Friend WithEvents chkNoCRC As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCRC As System.Windows.Forms.CheckBox
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents クリアCToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents lv As System.Windows.Forms.ListView
