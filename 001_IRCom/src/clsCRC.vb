@@ -94,7 +94,6 @@ Public Class clsCRC
         'CRCチェックサム演算
         _CRC = CalcCRC16(_ByteRemoveCRC)
 
-        ReDim _ComCRC(1)
         ' The frame carries the high byte first, so 0x1234 is expected as 12 then 34.
         _ComCRC(0) = (_CRC >> 8) And &HFF
         _ComCRC(1) = _CRC And &HFF
@@ -151,11 +150,9 @@ Public Class clsCRC
     Public Function CalcCRC16(ByVal cp As Byte()) As UInt16
         ' Starts from zero with no final XOR, so an empty array yields 0.
         Dim crc As UInt16 = c_PPPINITFCS
-        Dim octet As Integer
         For Each b As Byte In cp
-            octet = CInt(b)
             ' Reflected form: each step consumes the low byte and shifts the register right.
-            crc = (crc >> 8) Xor crcTable(CUInt(crc Xor octet) And &HFFUI)
+            crc = (crc >> 8) Xor crcTable((crc Xor b) And &HFF)
         Next
         Return crc
     End Function

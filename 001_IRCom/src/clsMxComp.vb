@@ -438,7 +438,7 @@ Public Class clsMxComp
                     wdata = New Integer(_ProtocolID.size - 1) {}
 
                     For i As Integer = 0 To bytRes.Length - 1
-                        wdata(i) = Integer.Parse(CStr(bytRes(i)))
+                        wdata(i) = bytRes(i)
                     Next
 
                     ret = _com.WriteDeviceBlock(ProtocolID.szLabel, _ProtocolID.size, wdata)
@@ -639,7 +639,7 @@ Public Class clsMxComp
                         Next
 
                         For i As Integer = 0 To bytRes.Length - 1
-                            wdata(i) = Integer.Parse(CStr(bytRes(i)))
+                            wdata(i) = bytRes(i)
                         Next
 
                         ret = _com.WriteDeviceBlock(_OptionData.szLabel, _OptionData.size, wdata)
@@ -649,7 +649,6 @@ Public Class clsMxComp
                             RaiseEvent ComError(Me, New System.EventArgs)
                         End If
                     ElseIf _OptionData.strVal = "" Then
-                        bytRes = System.Text.Encoding.GetEncoding(932).GetBytes(_OptionData.strVal)
                         For i As Integer = 0 To _OptionData.size - 1
                             wdata(i) = 0
                         Next
@@ -708,7 +707,7 @@ Public Class clsMxComp
                 If _LoggingStatus = True Then
                     ' A start time is stamped only while StartTime still holds the midnight value
                     ' that Nothing leaves in a Date. A start time that is already set is kept.
-                    If _StartTime = CDate("#12:00:00 AM#") Then
+                    If _StartTime = #12:00:00 AM# Then
                         _StartTime = Now
                     End If
                     _EndTime = Nothing
@@ -726,7 +725,7 @@ Public Class clsMxComp
             If _ManualStatus <> _ManualStatusOld Then
                 _ManualStatusOld = _ManualStatus
                 If _ManualStatus = True Then
-                    If _StartTime = CDate("#12:00:00 AM#") Then
+                    If _StartTime = #12:00:00 AM# Then
                         _StartTime = Now
                     End If
                     _EndTime = Nothing

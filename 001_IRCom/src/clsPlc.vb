@@ -485,7 +485,6 @@ Public Class clsPlc
                             RaiseEvent PlcError(Me, New System.EventArgs)
                         End If
                     ElseIf _OptionData.strVal = "" Then
-                        Dim sdata() As Byte = System.Text.Encoding.GetEncoding(932).GetBytes(_OptionData.strVal)
                         For i As Integer = 0 To _OptionData.wdata.Length - 1
                             _OptionData.wdata(i) = 0
                         Next
@@ -542,7 +541,7 @@ Public Class clsPlc
                 ' The PLC flag and ManualStatus share StartTime and EndTime. Stopping either one
                 ' stamps EndTime and clears StartTime.
                 If _LoggingStatus Then
-                    If _StartTime = "#12:00:00 AM#" Then
+                    If _StartTime = #12:00:00 AM# Then
                         _StartTime = Now
                     End If
                     _EndTime = Nothing
@@ -556,7 +555,7 @@ Public Class clsPlc
             If _ManualStatus <> _ManualStatusOld Then
                 _ManualStatusOld = _ManualStatus
                 If _ManualStatus Then
-                    If _StartTime = "#12:00:00 AM#" Then
+                    If _StartTime = #12:00:00 AM# Then
                         _StartTime = Now
                     End If
                     _EndTime = Nothing

@@ -328,8 +328,7 @@ Public Class clsSerial
     Private Sub _timer_Tick(ByVal sender As Object, ByVal e As System.EventArgs)
         _timer.Enabled = False
         If _Connect = True Then
-            Dim CurTime As Date = Now
-            Dim duration As TimeSpan = CurTime.Subtract(RecvTimer)
+            Dim duration As TimeSpan = Now.Subtract(RecvTimer)
             If duration.TotalMilliseconds > _ErrorTimer Then
                 _Connect = False
 
@@ -358,8 +357,7 @@ Public Class clsSerial
                 ' frame that arrives after a long gap first drops the connection and discards any
                 ' partial frame. The next valid frame reconnects.
                 If _Connect Then
-                    Dim CurTime As Date = Now
-                    Dim duration As TimeSpan = CurTime.Subtract(RecvTimer)
+                    Dim duration As TimeSpan = Now.Subtract(RecvTimer)
                     If duration.TotalMilliseconds > _ErrorTimer Then
                         _Connect = False
 

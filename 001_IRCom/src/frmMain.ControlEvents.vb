@@ -326,8 +326,7 @@ Partial Public Class frmMain
             ' Only a change of communication system restarts the application. Changes to the log
             ' settings and logical number are stored without a restart.
             If comSystemTemp <> _g_Option.comSystem Then
-                Dim msg3 As String = "システムを再起動します。"
-                MessageBox.Show(msg3, "再起動確認")
+                MessageBox.Show("システムを再起動します。", "再起動確認")
                 SaveData()
                 Application.Restart()
             End If

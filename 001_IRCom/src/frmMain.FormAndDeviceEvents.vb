@@ -109,7 +109,6 @@ Partial Public Class frmMain
             txtAdrStart.Text = _g_PLC.StartAddress
             txtScanInterval.Text = _g_PLC.ScanInterval
             segMeasuredValue.Value = _g_PLC.MeasuredValue
-            Dim _t As New clsPlcWriteData
 
             'Protocol ID--------------------------------------------------------------------------------
             txtDevProtocolID.Text = _g_PLC.ProtocolID.devTyp
@@ -175,7 +174,6 @@ Partial Public Class frmMain
             ' _g_MxComp, not _g_PLC.
             txtScanInterval.Text = _g_MxComp.ScanInterval
             segMeasuredValue.Value = _g_MxComp.MeasuredValue
-            Dim _t As New clsMxWriteData
 
             'Protocol ID--------------------------------------------------------------------------------
             txtAdrProtocolID.Text = _g_MxComp.ProtocolID.devno
