@@ -2,8 +2,6 @@ Imports System.Runtime.InteropServices
 Imports System.Threading
 Imports MITSUBISHI.Component
 
-Imports IRCom.com
-
 'コンパネ
 'https://www.mitsubishielectric.co.jp/fa/comp/integrated/ia/cimon/mxc/g_spec.html
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
