@@ -13,7 +13,7 @@ Partial Public Class frmMain
         lv.Items.Clear()
     End Sub
 
-    'No CRC Modeステータスをセッティング
+    'CRC Modeステータスをセッティング
     Private Sub chkCRC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkCRC.CheckedChanged
         _g_Serial.CRCCheck = chkCRC.Checked
     End Sub
